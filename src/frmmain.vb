@@ -338,7 +338,7 @@ Public Class frmmain
         Try
             Dim RootKey As String = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon"
 
-            RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "AutoAdminLogon", 0, Microsoft.Win32.RegistryValueKind.String)
+            RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "AutoAdminLogon", "0", Microsoft.Win32.RegistryValueKind.String)
             RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "DefaultUserName", "", Microsoft.Win32.RegistryValueKind.String)
             ' The workgroup is written in upper case even when no account is the default.
             RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "DefaultDomainName", txtDomain.Text.ToUpper, Microsoft.Win32.RegistryValueKind.String)
@@ -348,9 +348,9 @@ Public Class frmmain
                     Dim sDefaultUser As String = item.SubItems.Item(ColNum_enum.UserName_cn).Text
                     Dim bDefaultUsr As Boolean = item.SubItems.Item(ColNum_enum.Default_cn).Text
                     Dim dwVal As Integer = IIf(bDefaultUsr, 1, 0)
-                    ' Winlogon reads AutoAdminLogon as a string, so the number is stored as "1" or
+                    ' Winlogon reads AutoAdminLogon as a string, so the number's text is stored: "1" or
                     ' "0". Inside this If, dwVal is always 1.
-                    RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "AutoAdminLogon", dwVal, Microsoft.Win32.RegistryValueKind.String)
+                    RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "AutoAdminLogon", CStr(dwVal), Microsoft.Win32.RegistryValueKind.String)
                     RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "DefaultUserName", sDefaultUser, Microsoft.Win32.RegistryValueKind.String)
                     RegistrySetValue(RegistryLevel_enum.LocalMachine, RootKey, "DefaultDomainName", txtDomain.Text.ToUpper, Microsoft.Win32.RegistryValueKind.String)
                 End If
@@ -428,7 +428,7 @@ Public Class frmmain
                 If item.SubItems.Item(ColNum_enum.Default_cn).Text Then
                     item.BackColor = Color.Green
                 Else
-                    If item.SubItems.Item(ColNum_enum.Visible_cn).Text Then
+                    If item.SubItems.Item(ColNum_enum.Visible_cn).Text = "True" Then
                         item.BackColor = Color.LightGreen
                     Else
                         item.BackColor = Color.LightGray
