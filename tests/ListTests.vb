@@ -24,8 +24,9 @@ Public Class ListTests
         Assert.Equal({"UnKnown", "Never", "Not Set", "False"}, Cells(oForm, "bin"))
         Dim sUsers = File.ReadAllLines("/etc/passwd").Select(Function(l) l.Split(":"c)(0))
         Dim sGroup = File.ReadAllLines("/etc/group").Select(Function(l) l.Split(":"c)(0)).First(Function(g) Not sUsers.Contains(g))
-        Assert.Equal(sUsers, oForm.lstUsers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-        Assert.DoesNotContain(sGroup, oForm.lstUsers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Dim sListed = oForm.lstUsers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
+        Assert.Equal(sUsers, sListed)
+        Assert.DoesNotContain(sGroup, sListed)
     End Sub
 
     <Fact>

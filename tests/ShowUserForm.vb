@@ -15,14 +15,12 @@ Friend Module ShowUserForm
     Public Const UserList As String = Winlogon & "\SpecialAccounts\UserList"
     Public Const ProfileList As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows NT\CurrentVersion\ProfileList"
 
-    Private ReadOnly msRegistryFolder As String = NewRegistryFolder()
-
-    Private Function NewRegistryFolder() As String
+    ' Runs before the module's first use, so before any registry access of the test run.
+    Sub New()
         Dim sFolder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(sFolder)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", sFolder)
-        Return sFolder
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Empties the registry folder, lets the test write its values, then shows the form.
