@@ -243,6 +243,7 @@ Public Class frmmain
                     itmX.SubItems.Add(sFullProfName)
                 End Using
             Next
+            regkey.Close()
         Catch ex As Exception
 
         End Try
@@ -260,7 +261,9 @@ Public Class frmmain
                 If dirChildEntry.SchemaClassName = "User" Then
                     ListOfUsers.Add(dirChildEntry.Name)
                 End If
+                dirChildEntry.Dispose()
             Next
+            directoryEntry.Dispose()
         Catch ex As Exception
             WriteToLog(msModuleName, "GetLocalUsers", ex.Message, Erl)
         End Try

@@ -34,9 +34,11 @@ Module modErrorHandling
             End If
             ' The extra vbCrLf adds a further blank line after the dashed separator, so entries
             ' stay apart.
-            oStream.Write(sLine & vbCrLf)
-            oStream.Flush()
-            oStream.Close()
+            Using oStream
+                oStream.Write(sLine & vbCrLf)
+                oStream.Flush()
+                oStream.Close()
+            End Using
             oStream = Nothing
 
             WriteToLog = True

@@ -21,14 +21,15 @@ Module modRegistry
                 Case RegistryLevel_enum.ClassesRoot
                     ' CreateSubKey also creates any missing parent keys under InFolder, and leaves
                     ' an existing key as it is.
-                    My.Computer.Registry.ClassesRoot.CreateSubKey(InFolder & "\" & KeyName)
+                    My.Computer.Registry.ClassesRoot.CreateSubKey(InFolder & "\" & KeyName).Close()
                 Case RegistryLevel_enum.CurrentConfig
-                    My.Computer.Registry.CurrentConfig.CreateSubKey(InFolder & "\" & KeyName)
+                    My.Computer.Registry.CurrentConfig.CreateSubKey(InFolder & "\" & KeyName).Close()
                 Case RegistryLevel_enum.CurrentUser
-                    My.Computer.Registry.CurrentUser.CreateSubKey(InFolder & "\" & KeyName)
+                    My.Computer.Registry.CurrentUser.CreateSubKey(InFolder & "\" & KeyName).Close()
                 Case RegistryLevel_enum.LocalMachine
-                    My.Computer.Registry.LocalMachine.CreateSubKey(InFolder & "\" & KeyName)
+                    My.Computer.Registry.LocalMachine.CreateSubKey(InFolder & "\" & KeyName).Close()
             End Select
+            RegistryCreateKey = True
         Catch ex As System.Exception
             WriteToLog(msModuleName, "RegistryCreateKey", ex.Message, Erl)
         End Try
@@ -50,6 +51,7 @@ Module modRegistry
                 Case RegistryLevel_enum.LocalMachine
                     My.Computer.Registry.LocalMachine.DeleteSubKeyTree(InFolder & "\" & KeyName)
             End Select
+            RegistryDeleteKey = True
         Catch ex As System.Exception
             WriteToLog(msModuleName, "RegistryDeleteKey", ex.Message, Erl)
         End Try
@@ -77,7 +79,9 @@ Module modRegistry
             ' ValueType must fit oValue, for example DWord with an Integer. A mismatch throws and
             ' is logged.
             oRegistryKey.SetValue(KeyName, oValue, ValueType)
+            oRegistryKey.Close()
             oRegistryKey = Nothing
+            RegistrySetValue = True
 
         Catch ex As System.Exception
             WriteToLog(msModuleName, "RegistrySetKey", ex.Message, Erl)
@@ -106,6 +110,7 @@ Module modRegistry
             If oRegistryKey Is Nothing Then
             Else
                 oReturnedValue = oRegistryKey.GetValue(KeyName, Nothing)
+                oRegistryKey.Close()
             End If
 
             RegistryGetValue = True

@@ -45,6 +45,12 @@ Namespace Global.System.DirectoryServices
             End Get
         End Property
 
+        ''' <summary>
+        ''' The accounts are read into text alone, so there is nothing to release.
+        ''' </summary>
+        Public Sub Dispose()
+        End Sub
+
         ' Each line of these files is "name:..."; blank and comment lines are passed over.
         Private Shared Sub AddAccounts(ByVal oChildren As List(Of DirectoryEntry), ByVal sFile As String, ByVal sSchemaClassName As String)
             For Each sLine As String In IO.File.ReadAllLines(sFile)

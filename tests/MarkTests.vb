@@ -67,6 +67,18 @@ Public Class MarkTests
     End Sub
 
     <Fact>
+    Public Sub RegistryFunctionsReportSuccess()
+        ShowMain()
+        Dim sWinlogon As String = Winlogon.Substring(Winlogon.IndexOf("\") + 1)
+
+        Assert.True(ShowUser.RegistryCreateKey(ShowUser.RegistryLevel_enum.LocalMachine, sWinlogon, "SpecialAccounts"))
+        Assert.True(ShowUser.RegistrySetValue(ShowUser.RegistryLevel_enum.LocalMachine, sWinlogon & "\SpecialAccounts\UserList", "root", 1, RegistryValueKind.DWord))
+        Assert.Equal(1, Registry.GetValue(UserList, "root", Nothing))
+        Assert.True(ShowUser.RegistryDeleteKey(ShowUser.RegistryLevel_enum.LocalMachine, sWinlogon, "SpecialAccounts"))
+        Assert.Null(Registry.LocalMachine.OpenSubKey(sWinlogon & "\SpecialAccounts"))
+    End Sub
+
+    <Fact>
     Public Sub WriteToLogWritesEntryBesideTheProgram()
         Dim sLog As String = Path.Combine(Path.GetDirectoryName(GetType(ShowUser.frmmain).Assembly.Location), "ShowUser_Log.txt")
         File.Delete(sLog)
