@@ -11,26 +11,25 @@ Module modErrorHandling
     ''' Returns True only when the entry reached the file. Any failure is swallowed, so logging
     ''' never raises into the caller's own error handler.
     ''' </summary>
-    Public Function WriteToLog(ByVal sModulemName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
+    Public Function WriteToLog(ByVal sModuleName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
         WriteToLog = False
         Try
 
             Dim sLine As String = ""
             sLine = sLine & "Date/Time: " & Format(Now(), "yyyy-MM-dd HH:mm:ss") & vbCrLf
-            sLine = sLine & "Module Name: " & sModulemName & vbCrLf
+            sLine = sLine & "Module Name: " & sModuleName & vbCrLf
             sLine = sLine & "Routine: " & sRoutine & vbCrLf
             sLine = sLine & "Line Number: " & ERL & vbCrLf
             sLine = sLine & "Message: " & sText & vbCrLf
             sLine = sLine & "----------------------------------------------" & vbCrLf & vbCrLf
             Debug.Print(sLine)
 
-            Dim FILE_NAME As String = sLogFile
-            Dim oFileInfo As New IO.FileInfo(FILE_NAME)
+            Dim oFileInfo As New IO.FileInfo(sLogFile)
             Dim oStream As IO.StreamWriter
             If oFileInfo.Exists Then
-                oStream = IO.File.AppendText(FILE_NAME)
+                oStream = IO.File.AppendText(sLogFile)
             Else
-                oStream = IO.File.CreateText(FILE_NAME)
+                oStream = IO.File.CreateText(sLogFile)
             End If
             ' The extra vbCrLf adds a further blank line after the dashed separator, so entries
             ' stay apart.
