@@ -43,10 +43,10 @@ Public Class frmmain
     Private Function ValidateControls() As Boolean
 
         Dim bRet As Boolean = False
-        Dim lTryCount As Integer
+        Dim iFailedCount As Integer
         Dim iVisibleCount As Integer
         Try
-            lTryCount = 0
+            iFailedCount = 0
             iVisibleCount = 0
             ' Only the text "True" counts, so "Not Set" rows do not satisfy the
             ' one-visible-account rule.
@@ -58,14 +58,14 @@ Public Class frmmain
             ' Both checks always run, so the user sees every message. The result is True only when
             ' none failed, and False on an exception.
             If iVisibleCount = 0 Then
-                lTryCount = lTryCount + 1
+                iFailedCount = iFailedCount + 1
                 MsgBox("You need at least one account visible.")
             End If
             If txtDomain.Text.Trim = "" Then
-                lTryCount = lTryCount + 1
+                iFailedCount = iFailedCount + 1
                 MsgBox("Workgroup Must Be Specified.")
             End If
-            bRet = (lTryCount = 0)
+            bRet = (iFailedCount = 0)
         Catch ex As Exception
 
         End Try
@@ -81,7 +81,7 @@ Public Class frmmain
         End
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmmain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             txtDomain.Text = My.User.Name.Substring(0, InStr(My.User.Name, "\") - 1)
             Me.Text = My.Application.Info.AssemblyName.ToString & " v." & My.Application.Info.Version.ToString
@@ -103,10 +103,10 @@ Public Class frmmain
             Cursor = Cursors.WaitCursor
             ' This must run before the loop, because PopulateMyUser looks names up in ListView1.
             LoadList()
-            Dim iUserList As List(Of String) = GetLocalUsers(".")
+            Dim ListOfUsers As List(Of String) = GetLocalUsers(".")
             lstUsers.Items.Clear()
             Dim lv1 As ListViewItem
-            For Each User As String In iUserList
+            For Each User As String In ListOfUsers
                 lv1 = lstUsers.Items.Add(User)
                 lv1.UseItemStyleForSubItems = True
                 If PopulateMyUser(lv1) = True Then
@@ -130,13 +130,13 @@ Public Class frmmain
 
     Private Sub ReadDefaultLogon()
         Try
-            Dim bSecurityChanges As Boolean
+            Dim bReadOk As Boolean
             Dim autoAdminVal As Object = Nothing
-            bSecurityChanges = RegistryGetValue(RegistryLevel_enum.LocalMachine, _
+            bReadOk = RegistryGetValue(RegistryLevel_enum.LocalMachine, _
                                   "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon", _
                                   "AutoAdminLogon", _
                                   autoAdminVal)
-            If bSecurityChanges = True Then
+            If bReadOk = True Then
                 If autoAdminVal Is Nothing Then
                     lblAutoLogin.Text = "Disabled"
                 Else
@@ -146,11 +146,11 @@ Public Class frmmain
                     If autoAdminVal = 1 Then
                         lblAutoLogin.Text = "Enabled"
                         Dim defaultUser As Object = Nothing
-                        bSecurityChanges = RegistryGetValue(RegistryLevel_enum.LocalMachine, _
+                        bReadOk = RegistryGetValue(RegistryLevel_enum.LocalMachine, _
                                              "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon", _
                                              "DefaultUserName", _
                                              defaultUser)
-                        If bSecurityChanges = True Then
+                        If bReadOk = True Then
                             If defaultUser Is Nothing Then
                             Else
                                 SetDefaultUserToList(defaultUser)
