@@ -84,7 +84,7 @@ Public Class frmmain
     Private Sub frmmain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             txtDomain.Text = My.User.Name.Substring(0, InStr(My.User.Name, "\") - 1)
-            Me.Text = My.Application.Info.AssemblyName.ToString & " v." & My.Application.Info.Version.ToString
+            Me.Text = My.Application.Info.AssemblyName & " v." & My.Application.Info.Version.ToString
 
             SetList()
             LoadMainList()
