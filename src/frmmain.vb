@@ -305,18 +305,18 @@ Public Class frmmain
     Private Sub cmdSaveChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSaveChanges.Click
         Try
             If ValidateControls() = True Then
-                Dim sToBeVisible As String
+                Dim sUserName As String
                 Dim sVisibleKeyPath As String
                 Dim dwVal As Integer
                 For Each item As ListViewItem In lstUsers.Items
-                    sToBeVisible = item.SubItems.Item(ColNum_enum.UserName_cn).Text
+                    sUserName = item.SubItems.Item(ColNum_enum.UserName_cn).Text
                     sVisibleKeyPath = "SOFTWARE\Microsoft\Windows NT\CurrentVersion\Winlogon\SpecialAccounts\UserList"
                     ' Only the exact text "True" counts as visible here. A row showing "Not Set"
                     ' or "False" gets 0 written, which hides that account from the sign-in screen.
                     Dim bVisible As Boolean = item.SubItems.Item(ColNum_enum.Visible_cn).Text = "True"
                     'if visible item == true then set value t 1 
                     dwVal = IIf(bVisible, 1, 0)
-                    RegistrySetValue(RegistryLevel_enum.LocalMachine, sVisibleKeyPath, sToBeVisible, dwVal, Microsoft.Win32.RegistryValueKind.DWord)
+                    RegistrySetValue(RegistryLevel_enum.LocalMachine, sVisibleKeyPath, sUserName, dwVal, Microsoft.Win32.RegistryValueKind.DWord)
                 Next
                 SaveDefaultUserToRegistry()
                 lblStatus.Text = "Changes Saved @ " & Format(Now, "yyyy-MM-dd HH:mm:ss")
